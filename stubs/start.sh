@@ -54,6 +54,8 @@ smtp=$data/smtp
 if [ ! -f "$smtp/cert.pem" ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -keyout "$smtp/key.pem" -out "$smtp/cert.pem" -days 3650 \
     -subj /CN=smtp.gmail.com -addext subjectAltName=DNS:smtp.gmail.com 2>/dev/null
+  # Mono's TLS trusts one certificate a subject: an older one for smtp.gmail.com goes.
+  rm -f "$HOME/.config/.mono/new-certs/Trust/$(openssl x509 -noout -subject_hash -in "$smtp/cert.pem").0"
   cert-sync --user "$smtp/cert.pem" >/dev/null
 fi
 [ -x "$smtp/tools/smtp4dev" ] || dotnet tool install Rnwood.Smtp4dev --version 3.15.0 --tool-path "$smtp/tools" >/dev/null

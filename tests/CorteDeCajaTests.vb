@@ -14,6 +14,17 @@ Public Class CorteDeCajaTests
         DeleteMails()
     End Sub
 
+    ''' <summary>
+    ''' The reports go beside the test host. A mail that was not sent keeps its attachment open, and
+    ''' Mono would refuse the next export to that name, so each test unlinks them.
+    ''' </summary>
+    Public Overrides Sub Dispose()
+        For Each report In Directory.GetFiles(Application.StartupPath, "reporte_*.pdf")
+            File.Delete(report)
+        Next
+        MyBase.Dispose()
+    End Sub
+
     Private Shared Function Accept(ByVal form As smtp_passwd, ByVal password As String) As List(Of String)
         form.TextBox1.Text = password
         Return Answering(Sub() form.KryptonButton1.PerformClick())

@@ -20,7 +20,7 @@ Public MustInherit Class JobTest
         SaveSetting("prendario", "keys", name, value)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         For Each pair In savedSettings
             SaveSetting("prendario", "keys", pair.Key, pair.Value)
         Next
