@@ -24,6 +24,11 @@ Public Class PagoTests
         Sql("delete from remanentes_cobrados where contrato = '31'")
     End Sub
 
+    Public Overrides Sub Dispose()
+        Directory.Delete(folder, True)
+        MyBase.Dispose()
+    End Sub
+
     Private Function TillRows(ByVal query As String) As DataTable
         Dim rows As New DataTable
         Using cn As New SQLiteConnection(till), cmd As New SQLiteCommand(query, cn)

@@ -95,7 +95,9 @@ Public MustInherit Class JobTest
         Dim file = Path.GetTempFileName()
         IO.File.WriteAllBytes(file, pdf)
         Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout " & file & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Return p.StandardOutput.ReadToEnd()
+            Dim text = p.StandardOutput.ReadToEnd()
+            IO.File.Delete(file)
+            Return text
         End Using
     End Function
 End Class
