@@ -76,7 +76,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
         End Sub
 
         ''' <summary>The report's name, its parameters, then one line a data row.</summary>
-        Public Function ContentLines() As List(Of String)
+        Friend Function ContentLines() As List(Of String)
             Dim lines As New List(Of String) From {Me.GetType().Name}
             For Each p In parameters
                 lines.Add(p.Key & ": " & Convert.ToString(p.Value))
