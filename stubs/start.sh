@@ -80,7 +80,12 @@ lpstat -p TICKET >/dev/null 2>&1 ||
 # A display.
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:77
-  [ -e /tmp/.X11-unix/X77 ] || { setsid Xvfb :77 -screen 0 1280x800x24 >"$data/xvfb.log" 2>&1 </dev/null & sleep 2; }
+  # A lock or socket left by an Xvfb that was killed is not a display: Xvfb replaces stale ones.
+  if ! kill -0 $(cat /tmp/.X77-lock 2>/dev/null) 2>/dev/null; then
+    : >"$data/xvfb.ready"
+    setsid Xvfb :77 -screen 0 1280x800x24 -displayfd 3 3>"$data/xvfb.ready" >"$data/xvfb.log" 2>&1 </dev/null &
+    for _ in $(seq 30); do [ -s "$data/xvfb.ready" ] && break; sleep 1; done
+  fi
 fi
 
 if [ "${1:-}" = --run ]; then
