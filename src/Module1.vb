@@ -66,6 +66,8 @@ Module Module1
         'Enviamos el mensaje
         Try
             mySmtpClient.Send(myMailMessage)
+            ' The attachment's file is released whether or not the mail was sent.
+            myMailMessage.Attachments.Dispose()
             myMailMessage = Nothing
 
             MsgBox("Mensaje Enviado")
@@ -74,6 +76,9 @@ Module Module1
             ' Send errors stop here and are not rethrown to the caller.
             MsgBox(ex.Message)
             MsgBox("NO SE PUDO ENVIAR")
+            myMailMessage.Attachments.Dispose()
+        Finally
+            mySmtpClient.Dispose()
         End Try
 
 
@@ -84,7 +89,7 @@ Module Module1
         Dim bui = New NpgsqlConnectionStringBuilder()
         bui.Database = "dorronor"
         bui.Host = GetSetting("Prendario", "Keys", "server", "")
-        bui.Password = "<db-password>"
+        bui.Password = GetSetting("Prendario", "Keys", "dbPassword", "")
         bui.UserName = "postgres"
         bui.Timeout = 1000
         driver = bui.ConnectionString

@@ -11,7 +11,7 @@ set -euo pipefail
 top=$(cd "$(dirname "$0")/.." && pwd)
 data=${PRENDARIO_DATA:-$HOME/prendario}
 user=$(id -un | tr '[:lower:]' '[:upper:]')
-mail_user=reportes@prendario.test mail_password=prendario
+mail_user=reportes@prendario.test mail_password=prendario db_password='<db-password>'
 mkdir -p "$data/smtp" "$data/caja/$user" "$data/fotos"
 
 # poppler-utils gives the tests pdftotext.
@@ -21,31 +21,33 @@ if [ -n "$missing" ]; then
   apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q $missing >"$data/apt.log"
 fi
 
-# PostgreSQL: the user and password that Module1.driver names, the database and its schema.
+# PostgreSQL: the user that Module1.driver names with the password of setting dbPassword, the
+# database and its schema.
 [ -n "$(pg_lsclusters -h)" ] || pg_createcluster "$(ls /usr/lib/postgresql | sort -V | tail -1)" main
 read -r pg_version pg_cluster _ pg_status _ < <(pg_lsclusters -h | head -1)
 [ "$pg_status" = online ] || pg_ctlcluster "$pg_version" "$pg_cluster" start
 psql_as_postgres() { su postgres -c "PGOPTIONS=--client-min-messages=warning psql -qtAX $*"; }
-psql_as_postgres "-c \"ALTER USER postgres PASSWORD '<db-password>'\""
+psql_as_postgres "-c \"ALTER USER postgres PASSWORD '$db_password'\""
 [ "$(psql_as_postgres "-c \"SELECT 1 FROM pg_database WHERE datname = 'dorronor'\"")" = 1 ] || su postgres -c "createdb dorronor"
 psql_as_postgres "-d dorronor" <"$top/src/sql/dorronor.sql"
 
 # The till's database of this user.
 sqlite3 "$data/caja/$user/caja.s3db" <"$top/src/sql/caja.sql"
 
-# The settings, where Mono's Visual Basic runtime keeps GetSetting("prendario", "keys", ...).
+# The settings, where Mono's Visual Basic runtime keeps GetSetting("prendario", "keys", ...): each
+# one that is absent is added.
 keys="$HOME/.mono/registry/CurrentUser/software/vb and vba program settings/prendario/keys"
-if [ ! -f "$keys/values.xml" ]; then
-  mkdir -p "$keys"
-  {
-    echo "<values>"
-    for pair in server=localhost "home=$data/caja" "saveImage=$data/fotos" "user=$user" ticket=TICKET \
-      "mailUser=$mail_user" emailFranq=franquicia@prendario.test EmailInfo=info@prendario.test sucursal=CENTRO; do
-      echo "<value name=\"${pair%%=*}\" type=\"string\">${pair#*=}</value>"
-    done
-    echo "</values>"
-  } >"$keys/values.xml"
-fi
+mkdir -p "$keys"
+[ -f "$keys/values.xml" ] || echo "<values>" >"$keys/values.xml"
+grep -v "</values>" "$keys/values.xml" >"$keys/values.new"
+xml_password=${db_password//</"&lt;"} && xml_password=${xml_password//>/"&gt;"}
+for pair in server=localhost "home=$data/caja" "saveImage=$data/fotos" "user=$user" ticket=TICKET \
+  "mailUser=$mail_user" emailFranq=franquicia@prendario.test EmailInfo=info@prendario.test sucursal=CENTRO \
+  "dbPassword=$xml_password"; do
+  grep -q "name=\"${pair%%=*}\"" "$keys/values.new" || echo "<value name=\"${pair%%=*}\" type=\"string\">${pair#*=}</value>" >>"$keys/values.new"
+done
+echo "</values>" >>"$keys/values.new"
+mv "$keys/values.new" "$keys/values.xml"
 
 # Gmail's SMTP server: smtp4dev with STARTTLS on 127.0.0.1:587, one account, and a certificate for
 # smtp.gmail.com that Mono trusts. Mono's TLS client offers only old signature algorithms, which
