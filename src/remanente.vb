@@ -6,11 +6,16 @@ Public Class remanente
     Dim contrato As String
     Private Sub remanente_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Dashes are dropped, the first five characters are skipped and the rest is read as hex.
-        ' For example, "ABCDE-1F" becomes "1F", which is 31. Input shorter than five characters, a
-        ' cancelled box, or non-hex text throws.
-        contrato = InputBox("INGRESA CONTRATO", "").ToString.Replace("-", "")
-        contrato = contrato.Substring(5, contrato.Length - 5)
-        contrato = Convert.ToInt64(contrato, 16)
+        ' For example, "ABCDE-1F" becomes "1F", which is 31. A cancelled box, input of five characters
+        ' or fewer, or non-hex text closes the form.
+        Try
+            contrato = InputBox("INGRESA CONTRATO", "").ToString.Replace("-", "")
+            contrato = contrato.Substring(5, contrato.Length - 5)
+            contrato = Convert.ToInt64(contrato, 16)
+        Catch ex As Exception
+            Me.Close()
+            Exit Sub
+        End Try
 
         Dim cmd As NpgsqlCommand
         Dim cn As New NpgsqlConnection(driver)

@@ -37,7 +37,10 @@ Public Class RemanenteTests
     End Sub
 
     <Fact>
-    Public Sub ContractsAlreadyPaidMissingOrWithoutClient()
+    Public Sub ContractsNotGivenAlreadyPaidMissingOrWithoutClient()
+        Using notGiven As New remanente
+            Assert.Empty(Answering(Sub() Assert.Equal(DialogResult.Cancel, notGiven.ShowDialog()), ""))
+        End Using
         Sql("insert into remanentes_cobrados (importe, contrato) values (10, '31')")
         Using paid As New remanente
             Assert.Equal({"EL REMANENTE YA FUE COBRADO"}, Open(paid, "ABCDE-1F"))
