@@ -14,10 +14,7 @@ Public Class CorteDeCajaTests
         DeleteMails()
     End Sub
 
-    ''' <summary>
-    ''' The reports go beside the test host. A mail that was not sent keeps its attachment open, and
-    ''' Mono would refuse the next export to that name, so each test unlinks them.
-    ''' </summary>
+    ''' <summary>The reports go beside the test host; each test removes them.</summary>
     Public Overrides Sub Dispose()
         For Each report In Directory.GetFiles(Application.StartupPath, "reporte_*.pdf")
             File.Delete(report)
@@ -54,10 +51,14 @@ Public Class CorteDeCajaTests
     End Sub
 
     <Fact>
-    Public Sub AWrongPasswordSendsNothing()
+    Public Sub AWrongPasswordOrNoServerSendsNothing()
         Using form As New smtp_passwd
             form.Show()
             Assert.Equal("NO SE PUDO ENVIAR", Accept(form, "wrong").Last())
+            ' The database can't be reached: the error is shown and the dialog can be used again.
+            Setting("server", "")
+            Assert.Single(Accept(form, MailPassword))
+            Assert.True(form.Enabled)
         End Using
         Assert.Empty(Mails())
     End Sub
