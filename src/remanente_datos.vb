@@ -131,7 +131,9 @@ Public Class remanente_datos
     ''' After a successful grab the preview is closed, so the picture box keeps the still frame.
     ''' </summary>
     Private Sub KryptonButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton1.Click
-        ' Copy current frame to the clipboard
+        ' Copy current frame to the clipboard; once the preview is closed nothing is copied, so an
+        ' earlier frame is not taken again.
+        Clipboard.Clear()
         SendMessage(hHwnd, WM_CAP_EDIT_COPY, 0, 0)
 
         ' Get an IDataobject that holds the clipboard data
@@ -151,11 +153,14 @@ Public Class remanente_datos
 
             ' close the preview window to preserve memory
             closepreviewWindow()
+            ' The timestamp is drawn into the new frame itself, so the saved file carries it. MMMM
+            ' writes the month name in the current culture.
+            gr = Graphics.FromImage(picCapture.Image)
+            Using fuente As New System.Drawing.Font("arial", 24, System.Drawing.FontStyle.Bold)
+                gr.DrawString(Now.ToString("yyyy-MMMM-dd HH:mm:ss"), fuente, Brushes.Green, 0, 0)
+            End Using
+            gr.Dispose()
         End If
-        ' The timestamp is drawn into the bitmap itself, so the saved file carries it. MMMM writes
-        ' the month name in the current culture.
-        gr = Graphics.FromImage(picCapture.Image)
-        gr.DrawString(Now.ToString("yyyy-MMMM-dd HH:mm:ss"), New System.Drawing.Font("arial", 24, System.Drawing.FontStyle.Bold), Brushes.Green, 0, 0)
 
 
     End Sub
@@ -177,9 +182,9 @@ Public Class remanente_datos
         Dim RUTA As String
         Dim nb As String
         ' The file name is characters 2-4 of the upper-cased Windows user name plus a 14-digit
-        ' timestamp. For example, user "admin" gives "DMI" + 14 digits + ".jpg". The user name
-        ' needs at least four characters or Substring throws.
-        nb = Environment.UserName.ToUpper.Substring(1, 3) + Now.ToString("yyyyMMddHHmmss") + ".jpg"
+        ' timestamp. For example, user "admin" gives "DMI" + 14 digits + ".jpg"; a shorter user name
+        ' gives fewer characters.
+        nb = Mid(Environment.UserName.ToUpper, 2, 3) + Now.ToString("yyyyMMddHHmmss") + ".jpg"
 
         ' Photos go in a REMS subfolder of the saveImage setting, which is created on first use.
         RUTA = My.Computer.FileSystem.CombinePath(GetSetting("prendario", "keys", "saveImage", ""), "REMS")
@@ -197,17 +202,21 @@ Public Class remanente_datos
             Exit Sub
         End If
         Try
-            picCapture.Image.Save(RUTA)
+            picCapture.Image.Save(RUTA, ImageFormat.Jpeg)
         Catch ex As Exception
             MsgBox("no se pudo procesar la imagen, intenta denuevo")
             Me.Enabled = True
             Exit Sub
         End Try
 
-        ' The till entry is written first, then the central payment row. Both use the same VALOR
-        ' and CONTRATO.
-        INICIA_CAJA(VALOR, "REMANENTE", "ABONO", CONTRATO, "COBRO DE REMANENTE")
-        APLICA_PAGO(nb)
+        ' The central payment row is written first, so a server that can't be reached leaves no till
+        ' entry; then the till entry. Both use the same VALOR and CONTRATO.
+        Try
+            APLICA_PAGO(nb)
+            INICIA_CAJA(VALOR, "REMANENTE", "ABONO", CONTRATO, "COBRO DE REMANENTE")
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
         Me.Enabled = True
     End Sub
     ''' <summary>
@@ -266,7 +275,7 @@ Public Class remanente_datos
     Public Sub INICIA_CAJA(ByVal IMPORTE As Double, ByVal operacion As String, ByVal tipo As String, ByVal CONTRATO As String, Optional ByVal concepto As String = "NO")
         Dim query As String
         If concepto = "NO" Then concepto = operacion
-        query = "insert into tmp_dinero (operacion,concepto,capital,interes,almacenaje,int_mor,alm_mor,penalizacion,comision,iva,usuario,fecha,hora,contrato,prenda,referencia,tipo,red) values(@operacion,@concepto,@capi,0,0,0,0,0,0,0,@user,@fecha,@hora,0,0,@user,@tipo,0)"
+        query = "insert into tmp_dinero (operacion,concepto,capital,interes,almacenaje,int_mor,alm_mor,penalizacion,comision,iva,usuario,fecha,hora,contrato,prenda,referencia,tipo,red) values(@operacion,@concepto,@capi,0,0,0,0,0,0,0,@user,@fecha,@hora,@contrato,0,@user,@tipo,0)"
         Using cn As New SQLiteConnection(lite_caja)
             Using cmd As New SQLiteCommand(query, cn)
                 cmd.Parameters.AddWithValue("@operacion", operacion)
@@ -278,6 +287,7 @@ Public Class remanente_datos
                 cmd.Parameters.AddWithValue("@fecha", Now.ToString("yyyy-MM-dd"))
                 cmd.Parameters.AddWithValue("@hora", Now.ToString("HH:mm:ss"))
                 cmd.Parameters.AddWithValue("@tipo", tipo)
+                cmd.Parameters.AddWithValue("@contrato", CONTRATO)
                 cn.Open()
                 cmd.ExecuteNonQuery()
                 cn.Close()

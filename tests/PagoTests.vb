@@ -38,14 +38,19 @@ Public Class PagoTests
         Return rows
     End Function
 
-    ''' <summary>Presses ACEPTAR with this photo, as remanente passes contract 31 and its 633R importe.</summary>
+    ''' <summary>
+    ''' Presses ACEPTAR with this photo, as remanente passes contract 31 and its 633R importe; the form
+    ''' is enabled again after it.
+    ''' </summary>
     Private Shared Function Accept(ByVal photo As Image) As List(Of String)
         Using form As New remanente_datos
             form.CONTRATO = "31"
             form.VALOR = 1234.56
             form.picCapture.Image = photo
             Dim onClick = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Return Answering(Sub() onClick.Invoke(form.KryptonButton2, {EventArgs.Empty}))
+            Dim texts = Answering(Sub() onClick.Invoke(form.KryptonButton2, {EventArgs.Empty}))
+            Assert.True(form.Enabled)
+            Return texts
         End Using
     End Function
 
@@ -56,14 +61,14 @@ Public Class PagoTests
         Dim name = Path.GetFileName(Directory.GetFiles(photos).Single())
         Assert.Matches("^" & User.Substring(1, 3) & "\d{14}\.jpg$", name)
         Dim cash = TillRows("select * from tmp_dinero").Rows.Cast(Of DataRow).Single()
-        Assert.Equal({1234.56, "REMANENTE", "COBRO DE REMANENTE", "ABONO", "CAJERO1", "CAJERO1"},
-                     {cash("capital"), cash("operacion"), cash("concepto"), cash("tipo"), cash("usuario"), cash("referencia")})
+        Assert.Equal({1234.56, "REMANENTE", "COBRO DE REMANENTE", "ABONO", "CAJERO1", "CAJERO1", "31"},
+                     {cash("capital"), cash("operacion"), cash("concepto"), cash("tipo"), cash("usuario"), cash("referencia"), cash("contrato")})
         Dim paid = Sql("select importe, foto_cliente, usuario, fecha_cobro = current_date as today from remanentes_cobrados where contrato = '31'").Rows.Cast(Of DataRow).Single()
         Assert.Equal({1234.56D, name, User, True}, {paid("importe"), paid("foto_cliente"), paid("usuario"), paid("today")})
     End Sub
 
     <Fact>
-    Public Sub NoPhotoOrATakenNameWritesNothing()
+    Public Sub NoPhotoATakenNameOrNoServerWritesNothing()
         Assert.Equal({"no se pudo procesar la imagen, intenta denuevo"}, Accept(Nothing))
         ' A photo of the same user in the same second is not overwritten.
         Directory.CreateDirectory(photos)
@@ -71,6 +76,11 @@ Public Class PagoTests
             File.WriteAllText(Path.Combine(photos, User.Substring(1, 3) & Now.AddSeconds(ahead).ToString("yyyyMMddHHmmss") & ".jpg"), "")
         Next
         Assert.Equal({"ERROR AL PROCESAR IMAGEN, INTENTA DENUEVO"}, Accept(New Bitmap(64, 48)))
+        ' The central database can't be reached: the error is shown and the till gets no entry.
+        Directory.Delete(photos, True)
+        Setting("server", "")
+        Assert.Single(Accept(New Bitmap(64, 48)))
+        Setting("server", "localhost")
         Assert.Equal(0, TillRows("select * from tmp_dinero").Rows.Count)
         Assert.Equal(0, Sql("select * from remanentes_cobrados where contrato = '31'").Rows.Count)
     End Sub
