@@ -11,8 +11,8 @@ Partial Public Class Form1
         Dim PARAMETRO As String = Environment.GetCommandLineArgs(1)
 
 
-        ' An empty first argument falls back to the mail dialog.
-        If PARAMETRO.Length = 0 Then PARAMETRO = "send"
+        ' A missing (PARAMETRO stays Nothing) or empty first argument falls back to the mail dialog.
+        If String.IsNullOrEmpty(PARAMETRO) Then PARAMETRO = "send"
 
         ' Both sides are upper-cased, so matching ignores case; any other argument leaves this
         ' form open.
