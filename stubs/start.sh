@@ -39,7 +39,7 @@ sqlite3 "$data/caja/$user/caja.s3db" <"$top/src/sql/caja.sql"
 keys="$HOME/.mono/registry/CurrentUser/software/vb and vba program settings/prendario/keys"
 mkdir -p "$keys"
 [ -f "$keys/values.xml" ] || echo "<values>" >"$keys/values.xml"
-grep -v "</values>" "$keys/values.xml" >"$keys/values.new"
+sed "s|</values>||" "$keys/values.xml" >"$keys/values.new"
 xml_password=${db_password//</"&lt;"} && xml_password=${xml_password//>/"&gt;"}
 for pair in server=localhost "home=$data/caja" "saveImage=$data/fotos" "user=$user" ticket=TICKET \
   "mailUser=$mail_user" emailFranq=franquicia@prendario.test EmailInfo=info@prendario.test sucursal=CENTRO \
