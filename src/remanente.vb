@@ -9,7 +9,7 @@ Public Class remanente
         ' For example, "ABCDE-1F" becomes "1F", which is 31. A cancelled box, input of five characters
         ' or fewer, or non-hex text closes the form.
         Try
-            contrato = InputBox("INGRESA CONTRATO", "").ToString.Replace("-", "")
+            contrato = InputBox("INGRESA CONTRATO", "").Replace("-", "")
             contrato = contrato.Substring(5, contrato.Length - 5)
             contrato = Convert.ToInt64(contrato, 16)
         Catch ex As Exception
