@@ -100,9 +100,6 @@ Public Class remanente_datos
     ''' If the driver does not connect, the window is destroyed straight away.
     ''' </summary>
     Private Sub OpenPreviewWindow()
-        Dim iHeight As Integer = picCapture.Height      ' get height of picHolder
-        Dim iWidth As Integer = picCapture.Width        ' get width of picHolder
-
         ' open Preview window in picturebox
         hHwnd = capCreateCaptureWindowA(iDevice, WS_VISIBLE Or WS_CHILD, 0, 0, 640, 480, picCapture.Handle.ToInt32, 0)
 
@@ -142,11 +139,8 @@ Public Class remanente_datos
         ' Check the datatype contained as a bitmap
         If Imdata.GetDataPresent(GetType(Bitmap)) Then
 
-            ' Clear previous picture
-            Dim bmpDest As New Bitmap(picCapture.Width, picCapture.Height)
-
             ' Convert clipboard data to Bitmap data
-            bmpDest = CType(Imdata.GetData(GetType(Bitmap)), Bitmap)
+            Dim bmpDest As Bitmap = CType(Imdata.GetData(GetType(Bitmap)), Bitmap)
 
             ' Set the picturebox image to the webcam picture
             picCapture.Image = bmpDest
@@ -240,7 +234,6 @@ Public Class remanente_datos
     End Sub
     Private Function md5bmp()
         On Error Resume Next
-        Dim md5
 
         Dim bmp As Bitmap = picCapture.Image
         'carga bits de la imagen 
@@ -262,8 +255,7 @@ Public Class remanente_datos
             sb.Append(I.ToString("X2"))
         Next
 
-        md5 = sb.ToString
-        Return md5
+        Return sb.ToString
 
     End Function
 
