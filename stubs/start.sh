@@ -25,7 +25,14 @@ fi
 # database and its schema.
 [ -n "$(pg_lsclusters -h)" ] || pg_createcluster "$(ls /usr/lib/postgresql | sort -V | tail -1)" main
 read -r pg_version pg_cluster _ pg_status _ < <(pg_lsclusters -h | head -1)
-[ "$pg_status" = online ] || pg_ctlcluster "$pg_version" "$pg_cluster" start
+if [ "$pg_status" != online ]; then
+  # A socket lock that a postmaster left when the machine stopped names a PID that another process may
+  # hold now, and PostgreSQL would not start: a lock whose PID is no postmaster goes.
+  for lock in /var/run/postgresql/.s.PGSQL.*.lock; do
+    [ "$(ps -o comm= -p "$(head -1 "$lock" 2>/dev/null)" 2>/dev/null)" = postgres ] || rm -f "$lock"
+  done
+  pg_ctlcluster "$pg_version" "$pg_cluster" start
+fi
 psql_as_postgres() { su postgres -c "PGOPTIONS=--client-min-messages=warning psql -qtAX $*"; }
 psql_as_postgres "-c \"ALTER USER postgres PASSWORD '$db_password'\""
 [ "$(psql_as_postgres "-c \"SELECT 1 FROM pg_database WHERE datname = 'dorronor'\"")" = 1 ] || su postgres -c "createdb dorronor"
