@@ -89,8 +89,9 @@ lpstat -p TICKET >/dev/null 2>&1 ||
 # A display.
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:77
-  # A lock or socket left by an Xvfb that was killed is not a display: Xvfb replaces stale ones.
-  if ! kill -0 $(cat /tmp/.X77-lock 2>/dev/null) 2>/dev/null; then
+  # Started with -displayfd, Xvfb writes no lock file: a running one is found by its command line. A
+  # socket left by an Xvfb that was killed is not a display: Xvfb replaces it.
+  if ! pgrep -f '^Xvfb :77 ' >/dev/null; then
     : >"$data/xvfb.ready"
     setsid Xvfb :77 -screen 0 1280x800x24 -displayfd 3 3>"$data/xvfb.ready" >"$data/xvfb.log" 2>&1 </dev/null &
     for _ in $(seq 30); do [ -s "$data/xvfb.ready" ] && break; sleep 1; done
